@@ -766,8 +766,8 @@ Partial Class Form1
         ' 
         ' GrpStatus
         ' 
-        GrpStatus.Controls.Add(LblVersion)
         GrpStatus.Controls.Add(BtnStatusCheck)
+        GrpStatus.Controls.Add(LblVersion)
         GrpStatus.Font = New Font("Segoe UI", 10F, FontStyle.Regular, GraphicsUnit.Point)
         GrpStatus.Location = New Point(20, 20)
         GrpStatus.Name = "GrpStatus"
@@ -1084,6 +1084,7 @@ Partial Class Form1
         ' 
         AutoScaleDimensions = New SizeF(8F, 20F)
         AutoScaleMode = AutoScaleMode.Font
+        Font = New Font("Segoe UI", 9F, FontStyle.Regular, GraphicsUnit.Point)
         ClientSize = New Size(830, 526)
         Controls.Add(TabControl1)
         Controls.Add(StatusStrip1)

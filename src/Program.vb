@@ -11,7 +11,9 @@ Module Program
     <STAThread()>
     Friend Sub Main(args As String())
         ' System-aware DPI scaling
+#If NETCOREAPP Then
         Application.SetHighDpiMode(HighDpiMode.SystemAware)
+#End If
         Application.EnableVisualStyles()
         ' This must run before any window is created, or it throws.
         Application.SetCompatibleTextRenderingDefault(False)
@@ -28,7 +30,7 @@ Module Program
     End Sub
 
     ''' <summary>Checks if the current process is running with full Administrator privileges.</summary>
-    Private Function IsAdmin() As Boolean
+    Friend Function IsAdmin() As Boolean
         Try
             Dim identity = WindowsIdentity.GetCurrent()
             Dim principal = New WindowsPrincipal(identity)

@@ -1,0 +1,56 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What the tests share: Form1 opened as Program opens it, clicks as a user makes them, and
+''' answers to the modal dialogs a click opens. Run through stubs/windows-host.sh.
+''' </summary>
+Module Host
+
+    ''' <summary>Opens Form1 as Program.Main does, with the given command line.</summary>
+    Function OpenForm(ParamArray args() As String) As Form1
+        Form1.StartupArgs = args
+        Dim f = New Form1()
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Shows the control's tab, then clicks it.</summary>
+    Sub Click(f As Form1, button As Button)
+        Dim page = button.Parent
+        While TypeOf page IsNot TabPage
+            page = page.Parent
+        End While
+        f.TabControl1.SelectedTab = page
+        Application.DoEvents()
+        button.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Answers every modal dialog that opens with the given result; the returned list collects
+    ''' each dialog's caption and message.
+    ''' </summary>
+    Function Answer(result As DialogResult) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToList()
+                    Dim message = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    seen.Add(dialog.Text & ": " & If(message?.GetValue(dialog), ""))
+                    dialog.DialogResult = result
+                Next
+            End Sub
+        timer.Start()
+        Return seen
+    End Function
+
+    ''' <summary>Sets (or, with Nothing, deletes) a value in the sandbox registry.</summary>
+    Sub SetValue(hive As RegistryKey, key As String, name As String, value As Object)
+        Using k = hive.CreateSubKey(key)
+            If value Is Nothing Then k.DeleteValue(name, False) Else k.SetValue(name, value)
+        End Using
+    End Sub
+
+End Module
