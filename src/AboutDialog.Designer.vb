@@ -120,6 +120,7 @@ Partial Class AboutDialog
         ' 
         AutoScaleDimensions = New SizeF(8F, 20F)
         AutoScaleMode = AutoScaleMode.Font
+        Font = New Font("Segoe UI", 9F, FontStyle.Regular, GraphicsUnit.Point)
         ClientSize = New Size(420, 310)
         Controls.Add(PicLogo)
         Controls.Add(BtnClose)

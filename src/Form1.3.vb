@@ -30,9 +30,7 @@ Partial Public Class Form1
             Environment.Exit(1)
         End If
 
-        LblVersion.Text = $"Windows Performance Tweaker v{APP_VERSION}" & vbCrLf &
-                          Tr("app.title") & vbCrLf &
-                          Tr("msg.backups_path", BackupDir)
+        ApplyVersionLabel()
 
         ' Startup initialization
         RefreshBackupList()
@@ -45,6 +43,13 @@ Partial Public Class Form1
         ApplyTooltips()
         ApplyModernStyle()
 
+    End Sub
+
+    ''' <summary>The version label: version, title and the backup folder, in the current language.</summary>
+    Private Sub ApplyVersionLabel()
+        LblVersion.Text = $"Windows Performance Tweaker v{APP_VERSION}" & vbCrLf &
+                          Tr("app.title") & vbCrLf &
+                          Tr("msg.backups_path", BackupDir)
     End Sub
 
     ''' <summary>

@@ -202,4 +202,61 @@ Partial Public Class Form1
         TextRenderer.DrawText(e.Graphics, page.Text, TabControl1.Font, e.Bounds, If(selected, SystemColors.HighlightText, page.ForeColor), TextFormatFlags.VerticalCenter Or TextFormatFlags.Left)
     End Sub
 
+    ''' <summary>
+    ''' Loads the chosen language, saves it for the next start, and re-applies the UI text, the
+    ''' tooltips and the version label. Filling the combo at load selects the current language,
+    ''' which is already applied.
+    ''' </summary>
+    Private Sub CboLanguage_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CboLanguage.SelectedIndexChanged
+        Dim item = TryCast(CboLanguage.SelectedItem, LangItem)
+        If item Is Nothing OrElse item.Code = LanguageManager.CurrentCode Then Return
+        LanguageManager.LoadLanguage(item.Code)
+        LanguageManager.SaveLanguagePreference(LanguageManager.CurrentCode)
+        LanguageManager.ApplyUIText(Me)
+        ApplyTooltips()
+        ApplyVersionLabel()
+    End Sub
+
+    ''' <summary>Loads (and saves) the chosen theme and applies it to the whole form.</summary>
+    Private Sub CboTheme_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CboTheme.SelectedIndexChanged
+        Dim name = CStr(CboTheme.SelectedItem)
+        If name Is Nothing OrElse name.ToLower() = ThemeManager.Current Then Return
+        ThemeManager.Load(name)
+        ThemeManager.Apply(Me)
+    End Sub
+
+    Private Sub BtnAbout_Click(sender As Object, e As EventArgs) Handles BtnAbout.Click
+        Using dialog As New AboutDialog(APP_VERSION)
+            dialog.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Reads the latest version from UPDATE_URL (WT_UPDATE_URL when set) and compares it with
+    ''' APP_VERSION: newer asks whether to open DOWNLOAD_URL, otherwise it says it is up to date.
+    ''' </summary>
+    Private Sub BtnCheckUpdate_Click(sender As Object, e As EventArgs) Handles BtnCheckUpdate.Click
+        Dim url = If(Environment.GetEnvironmentVariable("WT_UPDATE_URL"), UPDATE_URL)
+        Try
+            Dim latest As String
+            Using client As New HttpClient() With {.Timeout = TimeSpan.FromSeconds(15)}
+                latest = client.GetStringAsync(url).GetAwaiter().GetResult().Trim()
+            End Using
+            Log(Tr("msg.update_latest", latest, APP_VERSION))
+            If New Version(latest) > New Version(APP_VERSION) Then
+                StatusLabel.Text = Tr("msg.update_available", latest, APP_VERSION)
+                If MessageBox.Show(StatusLabel.Text, Tr("msg.update_title"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+                    Process.Start(New ProcessStartInfo(DOWNLOAD_URL) With {.UseShellExecute = True})
+                End If
+            Else
+                StatusLabel.Text = Tr("msg.up_to_date", APP_VERSION)
+                MessageBox.Show(StatusLabel.Text, Tr("msg.update_title"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
+        Catch ex As Exception
+            StatusLabel.Text = Tr("msg.update_failed", ex.GetBaseException().Message)
+            Log(StatusLabel.Text)
+            MessageBox.Show(StatusLabel.Text, Tr("msg.error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
 End Class

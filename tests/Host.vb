@@ -27,22 +27,26 @@ Module Host
         Application.DoEvents()
     End Sub
 
+    Private _answering As Timer
+
     ''' <summary>
     ''' Answers every modal dialog that opens with the given result; the returned list collects
-    ''' each dialog's caption and message.
+    ''' each dialog's caption, message and control texts.
     ''' </summary>
     Function Answer(result As DialogResult) As List(Of String)
         Dim seen As New List(Of String)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick,
+        ' Only the latest call answers.
+        _answering?.Dispose()
+        _answering = New Timer With {.Interval = 100}
+        AddHandler _answering.Tick,
             Sub()
                 For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToList()
                     Dim message = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                    seen.Add(dialog.Text & ": " & If(message?.GetValue(dialog), ""))
+                    seen.Add(dialog.Text & ": " & If(message?.GetValue(dialog), "") & " " & String.Join(" ", dialog.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
                     dialog.DialogResult = result
                 Next
             End Sub
-        timer.Start()
+        _answering.Start()
         Return seen
     End Function
 
