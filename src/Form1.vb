@@ -259,4 +259,157 @@ Partial Public Class Form1
         End Try
     End Sub
 
+    ''' <summary>The session backup's file name: one file per session, rewritten on each Apply.</summary>
+    Private ReadOnly _sessionBackupName As String = $"session_{DateTime.Now:yyyyMMdd_HHmmss_fff}.json"
+
+    ''' <summary>
+    ''' Writes one registry value for an Apply. The value's previous state goes into
+    ''' SessionBackups first, once per value per session, so the session backup holds what the
+    ''' session found before its first change.
+    ''' </summary>
+    Private Sub WriteRegistryValue(hive As RegistryKey, subKey As String, name As String, value As Object, kind As RegistryValueKind)
+        If Not SessionBackups.Any(Function(b) b.Hive = hive.Name AndAlso b.Key = subKey AndAlso b.Name = name) Then
+            SessionBackups.Add(ReadEntry(hive, subKey, name))
+        End If
+        Using key = hive.CreateSubKey(subKey)
+            key.SetValue(name, value, kind)
+        End Using
+        Log(Tr("msg.value_set", $"{hive.Name}\{subKey}\{name}", If(TypeOf value Is Byte(), BitConverter.ToString(value), value)))
+    End Sub
+
+    ''' <summary>Saves a list of entries as a backup file in BackupDir (JSON).</summary>
+    Private Sub SaveBackup(fileName As String, entries As List(Of BackupEntry))
+        Directory.CreateDirectory(BackupDir)
+        File.WriteAllText(Path.Combine(BackupDir, fileName), JsonSerializer.Serialize(entries, New JsonSerializerOptions With {.WriteIndented = True}))
+    End Sub
+
+    ''' <summary>Saves the session's backup after an Apply, so it shows in the list and can be restored.</summary>
+    Private Sub SaveSessionBackup()
+        If SessionBackups.Count = 0 Then Return
+        SaveBackup(_sessionBackupName, SessionBackups)
+        Log(Tr("msg.session_backup_saved", Path.Combine(BackupDir, _sessionBackupName)))
+        RefreshBackupList()
+    End Sub
+
+    ''' <summary>An entry's value as the registry takes it for the entry's kind.</summary>
+    Private Shared Function EntryValue(entry As BackupEntry) As Object
+        Select Case entry.Kind
+            Case NameOf(RegistryValueKind.DWord) : Return CInt(entry.Value)
+            Case NameOf(RegistryValueKind.QWord) : Return CLng(entry.Value)
+            Case NameOf(RegistryValueKind.MultiString) : Return entry.Value.Split(CChar(vbLf))
+            Case NameOf(RegistryValueKind.Binary)
+                Return If(entry.Value = "", Array.Empty(Of Byte)(), entry.Value.Split("-"c).Select(Function(h) Convert.ToByte(h, 16)).ToArray())
+            Case Else : Return entry.Value
+        End Select
+    End Function
+
+    ''' <summary>The selected backup's entries, or Nothing (after saying so) when none is selected.</summary>
+    Private Function SelectedBackup() As List(Of BackupEntry)
+        If LsvBackups.SelectedItems.Count = 0 Then
+            MessageBox.Show(Tr("msg.no_backup_selected"), Tr("msg.backup_title"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return Nothing
+        End If
+        Return JsonSerializer.Deserialize(Of List(Of BackupEntry))(File.ReadAllText(CStr(LsvBackups.SelectedItems(0).Tag)))
+    End Function
+
+    Private Sub BtnRegistrationApply_Click(sender As Object, e As EventArgs) Handles BtnRegistrationApply.Click
+        Try
+            WriteRegistryValue(Registry.LocalMachine, WinNtKey, "RegisteredOwner", TxtRegisteredOwner.Text, RegistryValueKind.String)
+            WriteRegistryValue(Registry.LocalMachine, WinNtKey, "RegisteredCompany", TxtRegisteredCompany.Text, RegistryValueKind.String)
+            StatusLabel.Text = Tr("msg.registration_applied")
+        Catch ex As Exception
+            ReportFailure(ex)
+        End Try
+        SaveSessionBackup()
+    End Sub
+
+    ''' <summary>Saves every KnownRegistryKeys value, or that it is absent, as a new backup file.</summary>
+    Private Sub BtnCreateBackup_Click(sender As Object, e As EventArgs) Handles BtnCreateBackup.Click
+        Try
+            Dim fileName = $"backup_{DateTime.Now:yyyyMMdd_HHmmss_fff}.json"
+            SaveBackup(fileName, KnownRegistryKeys.Select(Function(k) ReadEntry(k.Item1, k.Item2, k.Item3)).ToList())
+            StatusLabel.Text = Tr("msg.backup_created", Path.Combine(BackupDir, fileName))
+            Log(StatusLabel.Text)
+        Catch ex As Exception
+            ReportFailure(ex)
+        End Try
+        RefreshBackupList()
+    End Sub
+
+    ''' <summary>Writes every value of the selected backup back with its kind; absent ones are deleted.</summary>
+    Private Sub BtnRestoreSelected_Click(sender As Object, e As EventArgs) Handles BtnRestoreSelected.Click
+        Dim entries = SelectedBackup()
+        If entries Is Nothing OrElse MessageBox.Show(Tr("msg.restore_confirm", LsvBackups.SelectedItems(0).Text), Tr("msg.backup_title"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return
+        Try
+            For Each entry In entries
+                Dim hive = If(entry.Hive = Registry.LocalMachine.Name, Registry.LocalMachine, Registry.CurrentUser)
+                Using key = hive.CreateSubKey(entry.Key)
+                    If entry.Exists Then key.SetValue(entry.Name, EntryValue(entry), [Enum].Parse(GetType(RegistryValueKind), entry.Kind)) Else key.DeleteValue(entry.Name, False)
+                End Using
+                Log($"{entry.Hive}\{entry.Key}\{entry.Name} = {If(entry.Exists, entry.Value, Tr("msg.not_set"))}")
+            Next
+            UpdatePerUserSystemParameters()
+            StatusLabel.Text = Tr("msg.backup_restored", LsvBackups.SelectedItems(0).Text)
+            Log(StatusLabel.Text)
+        Catch ex As Exception
+            ReportFailure(ex)
+        End Try
+    End Sub
+
+    Private Sub BtnDeleteBackup_Click(sender As Object, e As EventArgs) Handles BtnDeleteBackup.Click
+        If SelectedBackup() Is Nothing OrElse MessageBox.Show(Tr("msg.delete_confirm", LsvBackups.SelectedItems(0).Text), Tr("msg.backup_title"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return
+        Try
+            File.Delete(CStr(LsvBackups.SelectedItems(0).Tag))
+            StatusLabel.Text = Tr("msg.backup_deleted", LsvBackups.SelectedItems(0).Text)
+            Log(StatusLabel.Text)
+        Catch ex As Exception
+            ReportFailure(ex)
+        End Try
+        RefreshBackupList()
+    End Sub
+
+    ''' <summary>
+    ''' Saves the selected backup as a "Windows Registry Editor Version 5.00" file: one section per
+    ''' key, strings quoted, DWORDs as dword:, binary as hex:, absent values as "name"=-.
+    ''' </summary>
+    Private Sub BtnExportReg_Click(sender As Object, e As EventArgs) Handles BtnExportReg.Click
+        Dim entries = SelectedBackup()
+        If entries Is Nothing Then Return
+        Using dialog As New SaveFileDialog With {.Filter = Tr("msg.reg_filter"), .FileName = LsvBackups.SelectedItems(0).Text & ".reg"}
+            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+            Dim reg As New System.Text.StringBuilder("Windows Registry Editor Version 5.00" & vbCrLf)
+            For Each section In entries.GroupBy(Function(en) $"{en.Hive}\{en.Key}")
+                reg.Append($"{vbCrLf}[{section.Key}]{vbCrLf}")
+                For Each entry In section
+                    Dim value = EntryValue(entry)
+                    reg.Append($"""{entry.Name.Replace("\", "\\").Replace("""", "\""")}""=")
+                    If Not entry.Exists Then
+                        reg.Append("-")
+                    ElseIf entry.Kind = NameOf(RegistryValueKind.DWord) Then
+                        reg.Append($"dword:{value:x8}")
+                    ElseIf entry.Kind = NameOf(RegistryValueKind.Binary) Then
+                        reg.Append("hex:" & entry.Value.Replace("-", ",").ToLowerInvariant())
+                    Else
+                        reg.Append($"""{entry.Value.Replace("\", "\\").Replace("""", "\""")}""")
+                    End If
+                    reg.Append(vbCrLf)
+                Next
+            Next
+            Try
+                File.WriteAllText(dialog.FileName, reg.ToString(), System.Text.Encoding.Unicode)
+                StatusLabel.Text = Tr("msg.reg_exported", dialog.FileName)
+                Log(StatusLabel.Text)
+            Catch ex As Exception
+                ReportFailure(ex)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Says that a job failed, in the log, the status line and a message box.</summary>
+    Private Sub ReportFailure(ex As Exception)
+        StatusLabel.Text = Tr("msg.failed", ex.Message)
+        Log(StatusLabel.Text)
+        MessageBox.Show(StatusLabel.Text, Tr("msg.error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+    End Sub
+
 End Class

@@ -31,9 +31,9 @@ Module Host
 
     ''' <summary>
     ''' Answers every modal dialog that opens with the given result; the returned list collects
-    ''' each dialog's caption, message and control texts.
+    ''' each dialog's caption, message and control texts. A file dialog is filled in by fill.
     ''' </summary>
-    Function Answer(result As DialogResult) As List(Of String)
+    Function Answer(result As DialogResult, Optional fill As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         ' Only the latest call answers.
         _answering?.Dispose()
@@ -43,11 +43,16 @@ Module Host
                 For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToList()
                     Dim message = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                     seen.Add(dialog.Text & ": " & If(message?.GetValue(dialog), "") & " " & String.Join(" ", dialog.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                    dialog.DialogResult = result
+                    If fill Is Nothing Then dialog.DialogResult = result Else fill(dialog)
                 Next
             End Sub
         _answering.Start()
         Return seen
+    End Function
+
+    ''' <summary>A control and every control inside it.</summary>
+    Function Descendants(parent As Control) As IEnumerable(Of Control)
+        Return {parent}.Concat(parent.Controls.Cast(Of Control)().SelectMany(AddressOf Descendants))
     End Function
 
     ''' <summary>Sets (or, with Nothing, deletes) a value in the sandbox registry.</summary>
