@@ -412,4 +412,135 @@ Partial Public Class Form1
         MessageBox.Show(StatusLabel.Text, Tr("msg.error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
+    ''' <summary>Writes a KnownRegistryKeys value by its name, as a DWORD, string or binary value.</summary>
+    Private Sub WriteKnownValue(name As String, value As Object)
+        Dim known = KnownRegistryKeys.First(Function(k) k.Item3 = name)
+        WriteRegistryValue(known.Item1, known.Item2, name, value, If(TypeOf value Is String, RegistryValueKind.String, If(TypeOf value Is Byte(), RegistryValueKind.Binary, RegistryValueKind.DWord)))
+    End Sub
+
+    ''' <summary>
+    ''' Runs a Windows command-line program found on PATH, logs its output, and tells whether it
+    ''' exited with 0; a failure to start or a non-zero exit is logged.
+    ''' </summary>
+    Private Function RunCommand(fileName As String, arguments As String) As Boolean
+        Log($"> {fileName} {arguments}")
+        Try
+            Using p = Process.Start(New ProcessStartInfo(fileName, arguments) With {.UseShellExecute = False, .CreateNoWindow = True, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                Dim output = p.StandardOutput.ReadToEnd() & p.StandardError.ReadToEnd()
+                p.WaitForExit()
+                For Each line In output.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                    Log(line)
+                Next
+                If p.ExitCode = 0 Then Return True
+                Log(Tr("msg.command_failed", fileName, p.ExitCode))
+            End Using
+        Catch ex As Exception
+            Log(Tr("msg.command_failed", fileName, ex.Message))
+        End Try
+        Return False
+    End Function
+
+    ''' <summary>Says that nothing is checked on a tab, so the job did nothing.</summary>
+    Private Function NothingChecked(page As TabPage) As Boolean
+        If page.Controls.OfType(Of CheckBox)().Any(Function(c) c.Checked) Then Return False
+        MessageBox.Show(Tr("msg.nothing_checked"), page.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Writes the values of every checked visual tweak (all of them for best performance, which
+    ''' also sets VisualFXSetting to 2, otherwise 3 for custom), then has Windows reload them.
+    ''' </summary>
+    Private Sub BtnVisualApply_Click(sender As Object, e As EventArgs) Handles BtnVisualApply.Click
+        If NothingChecked(TabVisual) Then Return
+        Dim all = ChkBestPerformance.Checked
+        Try
+            If all OrElse ChkDisableTransparency.Checked Then WriteKnownValue("EnableTransparency", 0)
+            If all OrElse ChkDisableAnimations.Checked Then
+                WriteKnownValue("DisablePreviewDesktop", 1)
+                WriteKnownValue("DisallowShaking", 1)
+            End If
+            If all OrElse ChkDisableShadows.Checked Then WriteKnownValue("ListviewShadow", 0)
+            If all OrElse ChkDisableMenuAnim.Checked Then WriteKnownValue("MenuShowDelay", "0")
+            If all OrElse ChkDisableTaskbarAnim.Checked Then WriteKnownValue("TaskbarAnimations", 0)
+            If all OrElse ChkDisableWinAnim.Checked Then
+                WriteKnownValue("MinAnimate", "0")
+                WriteKnownValue("EnableSnapAssist", 0)
+                WriteKnownValue("EnableSnapFlyout", 0)
+            End If
+            If all OrElse ChkDisableListAnim.Checked Then
+                WriteKnownValue("ListviewAlphaSelect", 0)
+                WriteKnownValue("SmoothScroll", 0)
+            End If
+            If all OrElse ChkDisableTooltipAnim.Checked Then WriteKnownValue("EnableBalloonTips", 0)
+            If all OrElse ChkDisableComboAnim.Checked Then
+                ' The combo-box animation is bit 0x04 of the mask's first byte; the other bits stay.
+                ' Without a mask, Windows 10's default one is the base.
+                Dim mask = If(TryCast(Registry.CurrentUser.OpenSubKey("Control Panel\Desktop")?.GetValue("UserPreferencesMask"), Byte()), New Byte() {&H9E, &H1E, &H7, &H80, &H12, 0, 0, 0})
+                mask(0) = mask(0) And Not CByte(&H4)
+                WriteKnownValue("UserPreferencesMask", mask)
+            End If
+            WriteKnownValue("VisualFXSetting", If(all, 2, 3))
+            UpdatePerUserSystemParameters()
+            StatusLabel.Text = Tr("msg.visual_applied")
+            Log(StatusLabel.Text)
+        Catch ex As Exception
+            ReportFailure(ex)
+        End Try
+        SaveSessionBackup()
+    End Sub
+
+    Private Sub BtnSelectAll_Click(sender As Object, e As EventArgs) Handles BtnSelectAll.Click
+        For Each box In TabVisual.Controls.OfType(Of CheckBox)()
+            box.Checked = True
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Writes the values of every checked network tweak (HKLM) and runs netsh for the four global
+    ''' TCP settings; a netsh failure is reported once all tweaks have run.
+    ''' </summary>
+    Private Sub BtnNetworkApply_Click(sender As Object, e As EventArgs) Handles BtnNetworkApply.Click
+        If NothingChecked(TabNetwork) Then Return
+        Dim netshOk = True
+        Try
+            If ChkEphemeral.Checked Then
+                WriteKnownValue("MaxUserPort", 65534)
+                WriteKnownValue("TcpTimedWaitDelay", 30)
+            End If
+            If ChkRSS.Checked Then
+                WriteKnownValue("EnableRSS", 1)
+                WriteKnownValue("MaxNumRssCpus", Environment.ProcessorCount)
+            End If
+            If ChkTCPAck.Checked Then WriteKnownValue("TCPDelAckTicks", 0)
+            If ChkSystemResponsiveness.Checked Then WriteKnownValue("SystemResponsiveness", 10)
+            If ChkDSCP.Checked Then
+                WriteKnownValue("DSCP Value", "46")
+                WriteKnownValue("Do not use NLA", "1")
+            End If
+            If ChkMaxConnections.Checked Then WriteKnownValue("TcpNumConnections", &HFFFFFE)
+            If ChkNagle.Checked Then
+                Const interfaces = "SYSTEM\CurrentControlSet\Services\Tcpip\Parameters\Interfaces"
+                For Each subKeyName In If(Registry.LocalMachine.OpenSubKey(interfaces)?.GetSubKeyNames(), Array.Empty(Of String)())
+                    WriteRegistryValue(Registry.LocalMachine, $"{interfaces}\{subKeyName}", "TcpAckFrequency", 1, RegistryValueKind.DWord)
+                    WriteRegistryValue(Registry.LocalMachine, $"{interfaces}\{subKeyName}", "TCPNoDelay", 1, RegistryValueKind.DWord)
+                Next
+            End If
+            If ChkDisableThrottling.Checked Then WriteRegistryValue(Registry.LocalMachine, "SOFTWARE\Microsoft\Windows NT\CurrentVersion\Multimedia\SystemProfile", "NetworkThrottlingIndex", &HFFFFFFFF, RegistryValueKind.DWord)
+            If ChkTcpAuto.Checked Then netshOk = RunCommand("netsh", "int tcp set global autotuninglevel=normal") And netshOk
+            If ChkTcpWindowScale.Checked Then netshOk = RunCommand("netsh", "int tcp set global rfc1323=enabled") And netshOk
+            If ChkTcpFastOpen.Checked Then netshOk = RunCommand("netsh", "int tcp set global fastopen=enabled") And netshOk
+            If ChkTcpChimney.Checked Then netshOk = RunCommand("netsh", "int tcp set global chimney=disabled") And netshOk
+            If netshOk Then
+                StatusLabel.Text = Tr("msg.network_applied")
+                Log(StatusLabel.Text)
+            Else
+                ReportFailure(New Exception(Tr("msg.netsh_failed")))
+            End If
+        Catch ex As Exception
+            ReportFailure(ex)
+        End Try
+        SaveSessionBackup()
+    End Sub
+
 End Class
