@@ -543,4 +543,69 @@ Partial Public Class Form1
         SaveSessionBackup()
     End Sub
 
+    ''' <summary>
+    ''' Deletes what it can inside a folder: its files, then its emptied subfolders. A file that is
+    ''' locked or cannot be deleted is skipped and counted. Returns the bytes freed.
+    ''' </summary>
+    Private Function CleanFolder(folder As DirectoryInfo, ByRef skipped As Integer) As Long
+        Dim freed As Long = 0
+        If Not folder.Exists Then Return 0
+        For Each fi In folder.GetFiles()
+            Try
+                Dim size = fi.Length
+                fi.Delete()
+                freed += size
+            Catch
+                skipped += 1
+            End Try
+        Next
+        For Each subFolder In folder.GetDirectories()
+            freed += CleanFolder(subFolder, skipped)
+            ' A folder that still holds a skipped file stays.
+            Try : subFolder.Delete() : Catch : End Try
+        Next
+        Return freed
+    End Function
+
+    ''' <summary>
+    ''' Cleans every checked location (its folders found from the environment), logging the bytes
+    ''' freed per location and in total, then runs DISM's component cleanup when checked.
+    ''' </summary>
+    Private Sub BtnCleanupRun_Click(sender As Object, e As EventArgs) Handles BtnCleanupRun.Click
+        If NothingChecked(TabCleanup) Then Return
+        Dim windows = Environment.GetEnvironmentVariable("SystemRoot")
+        Dim local = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
+        Dim wer = Path.Combine(Environment.GetEnvironmentVariable("ProgramData"), "Microsoft\Windows\WER")
+        Dim firefox = New DirectoryInfo(Path.Combine(local, "Mozilla\Firefox\Profiles"))
+        Dim locations = {
+            (ChkTempFiles, {Path.GetTempPath(), Path.Combine(windows, "Temp")}),
+            (ChkInternetFiles, {Path.Combine(local, "Microsoft\Windows\INetCache")}),
+            (ChkSoftwareDist, {Path.Combine(windows, "SoftwareDistribution\Download")}),
+            (ChkPrefetch, {Path.Combine(windows, "Prefetch")}),
+            (ChkRecycleBin, {Environment.GetEnvironmentVariable("SystemDrive") & "\$Recycle.Bin"}),
+            (ChkWER, {Path.Combine(wer, "ReportArchive"), Path.Combine(wer, "ReportQueue")}),
+            (ChkDeliveryOpt, {Path.Combine(windows, "SoftwareDistribution\DeliveryOptimization")}),
+            (ChkBrowserCache, {Path.Combine(local, "Google\Chrome\User Data\Default\Cache"),
+                               Path.Combine(local, "Microsoft\Edge\User Data\Default\Cache"),
+                               Path.Combine(local, "BraveSoftware\Brave-Browser\User Data\Default\Cache")}.Concat(
+                               If(firefox.Exists, firefox.GetDirectories().Select(Function(p) Path.Combine(p.FullName, "cache2")), {})).ToArray())
+        }
+        Dim total As Long = 0
+        Dim skipped = 0
+        Try
+            For Each place In locations.Where(Function(l) l.Item1.Checked)
+                Dim freed = place.Item2.Sum(Function(folder) CleanFolder(New DirectoryInfo(folder), skipped))
+                Log(Tr("msg.cleanup_location", place.Item1.Text, freed))
+                total += freed
+            Next
+            StatusLabel.Text = Tr("msg.cleanup_total", total, skipped)
+            Log(StatusLabel.Text)
+        Catch ex As Exception
+            ReportFailure(ex)
+        End Try
+        If ChkDismBackup.Checked AndAlso Not RunCommand("dism.exe", "/Online /Cleanup-Image /StartComponentCleanup") Then
+            ReportFailure(New Exception(Tr("msg.dism_failed")))
+        End If
+    End Sub
+
 End Class

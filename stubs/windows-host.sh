@@ -20,6 +20,12 @@ export ProgramData="$sandbox/ProgramData" TMPDIR="$sandbox/Temp" TEMP="$sandbox/
 export XDG_DATA_HOME="$HOME/.local/share" LOCALAPPDATA="$HOME/.local/share"
 export PATH="$stubs/bin:$PATH" WT_STUB_LOG="$sandbox/commands.log"
 mkdir -p "$HOME/.mono" "$TMPDIR" "$LOCALAPPDATA" "$ProgramData" "$SystemDrive"
+# The folders Disk Cleanup cleans, empty: tests and tries put their own files in.
+mkdir -p "$SystemRoot"/{Temp,Prefetch,SoftwareDistribution/Download,SoftwareDistribution/DeliveryOptimization} \
+  "$SystemDrive/\$Recycle.Bin" "$ProgramData"/Microsoft/Windows/WER/{ReportArchive,ReportQueue} \
+  "$LOCALAPPDATA"/{Microsoft/Windows/INetCache,"Google/Chrome/User Data/Default/Cache"} \
+  "$LOCALAPPDATA"/{"Microsoft/Edge/User Data/Default/Cache","BraveSoftware/Brave-Browser/User Data/Default/Cache"} \
+  "$LOCALAPPDATA/Mozilla/Firefox/Profiles/default/cache2"
 
 # A registry value, seeded only where the key has no values yet: hive key name type value.
 seed() {
