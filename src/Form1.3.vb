@@ -38,6 +38,7 @@ Partial Public Class Form1
 
         ' Process command-line tab
         SelectStartupTab()
+        TimerMemMonitor.Start()
 
         ' Runs after the language is loaded so the tooltips are localized.
         ApplyTooltips()

@@ -596,6 +596,7 @@ Partial Class Form1
         ' 
         ' LblMemTotal
         ' 
+        LblMemTotal.AutoSize = True
         LblMemTotal.Font = New Font("Segoe UI", 10F, FontStyle.Regular, GraphicsUnit.Point)
         LblMemTotal.Location = New Point(14, 24)
         LblMemTotal.Name = "LblMemTotal"
@@ -604,6 +605,7 @@ Partial Class Form1
         ' 
         ' LblMemAvailable
         ' 
+        LblMemAvailable.AutoSize = True
         LblMemAvailable.Font = New Font("Segoe UI", 10F, FontStyle.Regular, GraphicsUnit.Point)
         LblMemAvailable.Location = New Point(14, 50)
         LblMemAvailable.Name = "LblMemAvailable"
@@ -612,6 +614,7 @@ Partial Class Form1
         ' 
         ' LblMemInUse
         ' 
+        LblMemInUse.AutoSize = True
         LblMemInUse.Font = New Font("Segoe UI", 10F, FontStyle.Regular, GraphicsUnit.Point)
         LblMemInUse.Location = New Point(320, 24)
         LblMemInUse.Name = "LblMemInUse"
@@ -620,6 +623,7 @@ Partial Class Form1
         ' 
         ' LblMemCached
         ' 
+        LblMemCached.AutoSize = True
         LblMemCached.Font = New Font("Segoe UI", 10F, FontStyle.Regular, GraphicsUnit.Point)
         LblMemCached.Location = New Point(320, 50)
         LblMemCached.Name = "LblMemCached"

@@ -76,6 +76,27 @@ Partial Public Class Form1
     Private Shared Function EmptyWorkingSet(hProcess As IntPtr) As Boolean
     End Function
 
+    ''' <summary>
+    ''' Fills PERFORMANCE_INFORMATION; its cb field and the size argument must both hold the
+    ''' structure's size. Page counts are multiplied by PageSize to give bytes.
+    ''' </summary>
+    <DllImport("psapi.dll", EntryPoint:="GetPerformanceInfo", SetLastError:=True)>
+    Private Shared Function GetPerformanceInfo(ByRef pPerformanceInformation As PERFORMANCE_INFORMATION, cb As Integer) As Boolean
+    End Function
+
+    ''' <summary>Enables a privilege of the process's token by its number; returns an NTSTATUS.</summary>
+    <DllImport("ntdll.dll", EntryPoint:="RtlAdjustPrivilege")>
+    Private Shared Function RtlAdjustPrivilege(privilege As Integer, <MarshalAs(UnmanagedType.U1)> enable As Boolean, <MarshalAs(UnmanagedType.U1)> currentThread As Boolean, <MarshalAs(UnmanagedType.U1)> ByRef wasEnabled As Boolean) As Integer
+    End Function
+
+    ''' <summary>
+    ''' With SystemMemoryListInformation and MemoryPurgeStandbyList it empties the standby list;
+    ''' needs SeProfileSingleProcessPrivilege. Returns an NTSTATUS, 0 on success.
+    ''' </summary>
+    <DllImport("ntdll.dll", EntryPoint:="NtSetSystemInformation")>
+    Private Shared Function NtSetSystemInformation(systemInformationClass As Integer, ByRef systemInformation As Integer, systemInformationLength As Integer) As Integer
+    End Function
+
     Private Const WinNtKey As String = "SOFTWARE\Microsoft\Windows NT\CurrentVersion"
 
     ''' <summary>
@@ -606,6 +627,145 @@ Partial Public Class Form1
         If ChkDismBackup.Checked AndAlso Not RunCommand("dism.exe", "/Online /Cleanup-Image /StartComponentCleanup") Then
             ReportFailure(New Exception(Tr("msg.dism_failed")))
         End If
+    End Sub
+
+    Private Const SE_PROF_SINGLE_PROCESS_PRIVILEGE As Integer = 13
+    Private Const SystemMemoryListInformation As Integer = 80
+    Private Const MemoryPurgeStandbyList As Integer = 4
+
+    ''' <summary>The Win32 PERFORMANCE_INFORMATION layout (SIZE_T fields as IntPtr).</summary>
+    <StructLayout(LayoutKind.Sequential)>
+    Private Structure PERFORMANCE_INFORMATION
+        Public cb As Integer
+        Public CommitTotal, CommitLimit, CommitPeak, PhysicalTotal, PhysicalAvailable As IntPtr
+        Public SystemCache, KernelTotal, KernelPaged, KernelNonpaged, PageSize As IntPtr
+        Public HandleCount, ProcessCount, ThreadCount As Integer
+    End Structure
+
+    ''' <summary>The memory figures from GlobalMemoryStatusEx.</summary>
+    Private Shared Function ReadMemoryStatus() As MEMORYSTATUSEX
+        Dim status = New MEMORYSTATUSEX With {.dwLength = CUInt(Marshal.SizeOf(GetType(MEMORYSTATUSEX)))}
+        If Not GlobalMemoryStatusEx(status) Then Throw New ComponentModel.Win32Exception()
+        Return status
+    End Function
+
+    ''' <summary>Shows total, available, in use and cached memory, and the memory load.</summary>
+    Private Sub RefreshMemoryInfo()
+        Dim status = ReadMemoryStatus()
+        Dim perf = New PERFORMANCE_INFORMATION With {.cb = Marshal.SizeOf(GetType(PERFORMANCE_INFORMATION))}
+        Dim cached = If(GetPerformanceInfo(perf, perf.cb), perf.SystemCache.ToInt64() * perf.PageSize.ToInt64(), 0L)
+        LblMemTotal.Text = Tr("msg.mem_total", status.ullTotalPhys / 1048576.0)
+        LblMemAvailable.Text = Tr("msg.mem_available", status.ullAvailPhys / 1048576.0)
+        LblMemInUse.Text = Tr("msg.mem_in_use", (status.ullTotalPhys - status.ullAvailPhys) / 1048576.0)
+        LblMemCached.Text = Tr("msg.mem_cached", cached / 1048576.0)
+        ProgMemUsage.Value = CInt(status.dwMemoryLoad)
+    End Sub
+
+    ''' <summary>Lists the processes with their working set, largest first.</summary>
+    Private Sub RefreshProcessList()
+        LsvProcesses.BeginUpdate()
+        LsvProcesses.Items.Clear()
+        For Each p In Process.GetProcesses().OrderByDescending(Function(x) x.WorkingSet64)
+            ' A process that has ended since the list was read is left out.
+            Try
+                LsvProcesses.Items.Add(New ListViewItem({p.ProcessName, p.Id.ToString(), (p.WorkingSet64 / 1048576.0).ToString("N1")}) With {.Tag = p.Id})
+            Catch
+            End Try
+            p.Dispose()
+        Next
+        LsvProcesses.EndUpdate()
+        BtnKillProcess.Enabled = LsvProcesses.SelectedItems.Count > 0
+    End Sub
+
+    ''' <summary>Logs the available memory before a job and now, and refreshes the figures.</summary>
+    Private Sub LogAvailableMemory(before As ULong)
+        Log(Tr("msg.mem_before_after", before / 1048576.0, ReadMemoryStatus().ullAvailPhys / 1048576.0))
+        RefreshMemoryInfo()
+    End Sub
+
+    Private Sub BtnRefresh_Click(sender As Object, e As EventArgs) Handles BtnRefresh.Click
+        RefreshMemoryInfo()
+        RefreshProcessList()
+    End Sub
+
+    ''' <summary>
+    ''' While the Memory tab is shown, refreshes the figures on each tick and the process list on
+    ''' every fifth, the first included.
+    ''' </summary>
+    Private Sub TimerMemMonitor_Tick(sender As Object, e As EventArgs) Handles TimerMemMonitor.Tick
+        If TabControl1.SelectedTab IsNot TabMemory Then Return
+        RefreshMemoryInfo()
+        If _memRefreshSkip = 0 Then RefreshProcessList()
+        _memRefreshSkip = (_memRefreshSkip + 1) Mod 5
+    End Sub
+
+    Private Sub LsvProcesses_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LsvProcesses.SelectedIndexChanged
+        BtnKillProcess.Enabled = LsvProcesses.SelectedItems.Count > 0
+    End Sub
+
+    ''' <summary>Trims the working set of every process it may open.</summary>
+    Private Sub BtnFreeMemory_Click(sender As Object, e As EventArgs) Handles BtnFreeMemory.Click
+        Dim before = ReadMemoryStatus().ullAvailPhys
+        Dim trimmed = 0
+        For Each p In Process.GetProcesses()
+            ' A process it may not open, or that has ended, is left alone.
+            Try
+                If EmptyWorkingSet(p.Handle) Then trimmed += 1
+            Catch
+            End Try
+            p.Dispose()
+        Next
+        StatusLabel.Text = Tr("msg.memory_trimmed", trimmed)
+        Log(StatusLabel.Text)
+        LogAvailableMemory(before)
+    End Sub
+
+    ''' <summary>Empties the standby list of the memory cache, after enabling the privilege it needs.</summary>
+    Private Sub BtnClearCache_Click(sender As Object, e As EventArgs) Handles BtnClearCache.Click
+        Dim before = ReadMemoryStatus().ullAvailPhys
+        Dim wasEnabled As Boolean
+        Dim command = MemoryPurgeStandbyList
+        Dim status = RtlAdjustPrivilege(SE_PROF_SINGLE_PROCESS_PRIVILEGE, True, False, wasEnabled)
+        If status = 0 Then status = NtSetSystemInformation(SystemMemoryListInformation, command, Marshal.SizeOf(command))
+        If status = 0 Then
+            StatusLabel.Text = Tr("msg.standby_cleared")
+            Log(StatusLabel.Text)
+        Else
+            ReportFailure(New Exception($"NTSTATUS 0x{status:X8}"))
+        End If
+        LogAvailableMemory(before)
+    End Sub
+
+    ''' <summary>Has Windows run the idle tasks it would otherwise run later.</summary>
+    Private Sub BtnReleaseIdle_Click(sender As Object, e As EventArgs) Handles BtnReleaseIdle.Click
+        Dim before = ReadMemoryStatus().ullAvailPhys
+        If RunCommand("rundll32.exe", "advapi32.dll,ProcessIdleTasks") Then
+            StatusLabel.Text = Tr("msg.idle_released")
+            Log(StatusLabel.Text)
+        Else
+            ReportFailure(New Exception(Tr("msg.idle_failed")))
+        End If
+        LogAvailableMemory(before)
+    End Sub
+
+    ''' <summary>Asks, then ends every selected process, and refreshes the list.</summary>
+    Private Sub BtnKillProcess_Click(sender As Object, e As EventArgs) Handles BtnKillProcess.Click
+        Dim selected = LsvProcesses.SelectedItems.Cast(Of ListViewItem)().ToList()
+        Dim names = String.Join(", ", selected.Select(Function(i) $"{i.Text} ({i.Tag})"))
+        If MessageBox.Show(Tr("msg.kill_confirm", names), Tr("msg.kill_title"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning) <> DialogResult.Yes Then Return
+        For Each item In selected
+            Try
+                Using p = Process.GetProcessById(CInt(item.Tag))
+                    p.Kill()
+                    p.WaitForExit(5000)
+                End Using
+                StatusLabel.Text = Tr("msg.process_killed", item.Text, item.Tag)
+                Log(StatusLabel.Text)
+            Catch ex As Exception
+                ReportFailure(ex)
+            End Try
+        Next
+        RefreshProcessList()
     End Sub
 
 End Class

@@ -8,6 +8,7 @@
 #include <stdio.h>
 #include <string.h>
 #include <sys/sysinfo.h>
+#include <unistd.h>
 
 typedef struct {
     uint32_t dwLength, dwMemoryLoad;
@@ -43,5 +44,38 @@ int GlobalMemoryStatusEx(MEMORYSTATUSEX *m)
     return 1;
 }
 
+typedef struct {
+    uint32_t cb;
+    size_t CommitTotal, CommitLimit, CommitPeak, PhysicalTotal, PhysicalAvailable;
+    size_t SystemCache, KernelTotal, KernelPaged, KernelNonpaged, PageSize;
+    uint32_t HandleCount, ProcessCount, ThreadCount;
+} PERFORMANCE_INFORMATION;
+
+/* Page counts from /proc/meminfo; the system cache is the page cache and buffers. */
+int GetPerformanceInfo(PERFORMANCE_INFORMATION *p, uint32_t cb)
+{
+    size_t page = (size_t)sysconf(_SC_PAGESIZE);
+    if (!p || cb < sizeof *p) return 0;
+    memset(p, 0, sizeof *p);
+    p->cb = sizeof *p;
+    p->PageSize = page;
+    p->CommitTotal = meminfo("Committed_AS") / page;
+    p->CommitLimit = p->CommitPeak = meminfo("CommitLimit") / page;
+    p->PhysicalTotal = meminfo("MemTotal") / page;
+    p->PhysicalAvailable = meminfo("MemAvailable") / page;
+    p->SystemCache = (meminfo("Cached") + meminfo("Buffers")) / page;
+    p->KernelNonpaged = meminfo("Slab") / page;
+    p->KernelTotal = p->KernelNonpaged;
+    return 1;
+}
+
+/* Nothing to trim, no privilege to enable, no standby list to purge: success, plainly. */
 int EmptyWorkingSet(void *process) { (void)process; return 1; }
+int RtlAdjustPrivilege(uint32_t privilege, unsigned char enable, unsigned char thread, unsigned char *was)
+{
+    (void)privilege; (void)enable; (void)thread;
+    if (was) *was = 0;
+    return 0;
+}
+int NtSetSystemInformation(int cls, void *info, uint32_t length) { (void)cls; (void)info; (void)length; return 0; }
 int UpdatePerUserSystemParameters(void) { return 1; }
