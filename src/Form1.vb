@@ -182,7 +182,7 @@ Partial Public Class Form1
             Dim entry = ReadEntry(known.Item1, known.Item2, known.Item3)
             Log($"{entry.Hive}\{entry.Key}\{entry.Name} = {If(entry.Exists, entry.Value, Tr("msg.not_set"))}")
         Next
-        StatusLabel.Text = Tr("msg.status_done")
+        ReportDone(Tr("msg.status_done"))
     End Sub
 
     Private Sub BtnStatusCheck_Click(sender As Object, e As EventArgs) Handles BtnStatusCheck.Click
@@ -274,9 +274,7 @@ Partial Public Class Form1
                 MessageBox.Show(StatusLabel.Text, Tr("msg.update_title"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
-            StatusLabel.Text = Tr("msg.update_failed", ex.GetBaseException().Message)
-            Log(StatusLabel.Text)
-            MessageBox.Show(StatusLabel.Text, Tr("msg.error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ReportFailure(Tr("msg.update_failed", ex.GetBaseException().Message))
         End Try
     End Sub
 
@@ -324,12 +322,15 @@ Partial Public Class Form1
         End Select
     End Function
 
-    ''' <summary>The selected backup's entries, or Nothing (after saying so) when none is selected.</summary>
-    Private Function SelectedBackup() As List(Of BackupEntry)
-        If LsvBackups.SelectedItems.Count = 0 Then
-            MessageBox.Show(Tr("msg.no_backup_selected"), Tr("msg.backup_title"), MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Return Nothing
-        End If
+    ''' <summary>Says so when no backup is selected in the list.</summary>
+    Private Function NoBackupSelected() As Boolean
+        If LsvBackups.SelectedItems.Count > 0 Then Return False
+        MessageBox.Show(Tr("msg.no_backup_selected"), Tr("msg.backup_title"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Return True
+    End Function
+
+    ''' <summary>The entries of the selected backup file.</summary>
+    Private Function SelectedBackupEntries() As List(Of BackupEntry)
         Return JsonSerializer.Deserialize(Of List(Of BackupEntry))(File.ReadAllText(CStr(LsvBackups.SelectedItems(0).Tag)))
     End Function
 
@@ -337,9 +338,9 @@ Partial Public Class Form1
         Try
             WriteRegistryValue(Registry.LocalMachine, WinNtKey, "RegisteredOwner", TxtRegisteredOwner.Text, RegistryValueKind.String)
             WriteRegistryValue(Registry.LocalMachine, WinNtKey, "RegisteredCompany", TxtRegisteredCompany.Text, RegistryValueKind.String)
-            StatusLabel.Text = Tr("msg.registration_applied")
+            ReportDone(Tr("msg.registration_applied"))
         Catch ex As Exception
-            ReportFailure(ex)
+            ReportFailure(Tr("msg.failed", ex.Message))
         End Try
         SaveSessionBackup()
     End Sub
@@ -349,20 +350,18 @@ Partial Public Class Form1
         Try
             Dim fileName = $"backup_{DateTime.Now:yyyyMMdd_HHmmss_fff}.json"
             SaveBackup(fileName, KnownRegistryKeys.Select(Function(k) ReadEntry(k.Item1, k.Item2, k.Item3)).ToList())
-            StatusLabel.Text = Tr("msg.backup_created", Path.Combine(BackupDir, fileName))
-            Log(StatusLabel.Text)
+            ReportDone(Tr("msg.backup_created", Path.Combine(BackupDir, fileName)))
         Catch ex As Exception
-            ReportFailure(ex)
+            ReportFailure(Tr("msg.failed", ex.Message))
         End Try
         RefreshBackupList()
     End Sub
 
     ''' <summary>Writes every value of the selected backup back with its kind; absent ones are deleted.</summary>
     Private Sub BtnRestoreSelected_Click(sender As Object, e As EventArgs) Handles BtnRestoreSelected.Click
-        Dim entries = SelectedBackup()
-        If entries Is Nothing OrElse MessageBox.Show(Tr("msg.restore_confirm", LsvBackups.SelectedItems(0).Text), Tr("msg.backup_title"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return
+        If NoBackupSelected() OrElse MessageBox.Show(Tr("msg.restore_confirm", LsvBackups.SelectedItems(0).Text), Tr("msg.backup_title"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return
         Try
-            For Each entry In entries
+            For Each entry In SelectedBackupEntries()
                 Dim hive = If(entry.Hive = Registry.LocalMachine.Name, Registry.LocalMachine, Registry.CurrentUser)
                 Using key = hive.CreateSubKey(entry.Key)
                     If entry.Exists Then key.SetValue(entry.Name, EntryValue(entry), [Enum].Parse(GetType(RegistryValueKind), entry.Kind)) Else key.DeleteValue(entry.Name, False)
@@ -370,21 +369,19 @@ Partial Public Class Form1
                 Log($"{entry.Hive}\{entry.Key}\{entry.Name} = {If(entry.Exists, entry.Value, Tr("msg.not_set"))}")
             Next
             UpdatePerUserSystemParameters()
-            StatusLabel.Text = Tr("msg.backup_restored", LsvBackups.SelectedItems(0).Text)
-            Log(StatusLabel.Text)
+            ReportDone(Tr("msg.backup_restored", LsvBackups.SelectedItems(0).Text))
         Catch ex As Exception
-            ReportFailure(ex)
+            ReportFailure(Tr("msg.failed", ex.Message))
         End Try
     End Sub
 
     Private Sub BtnDeleteBackup_Click(sender As Object, e As EventArgs) Handles BtnDeleteBackup.Click
-        If SelectedBackup() Is Nothing OrElse MessageBox.Show(Tr("msg.delete_confirm", LsvBackups.SelectedItems(0).Text), Tr("msg.backup_title"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return
+        If NoBackupSelected() OrElse MessageBox.Show(Tr("msg.delete_confirm", LsvBackups.SelectedItems(0).Text), Tr("msg.backup_title"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return
         Try
             File.Delete(CStr(LsvBackups.SelectedItems(0).Tag))
-            StatusLabel.Text = Tr("msg.backup_deleted", LsvBackups.SelectedItems(0).Text)
-            Log(StatusLabel.Text)
+            ReportDone(Tr("msg.backup_deleted", LsvBackups.SelectedItems(0).Text))
         Catch ex As Exception
-            ReportFailure(ex)
+            ReportFailure(Tr("msg.failed", ex.Message))
         End Try
         RefreshBackupList()
     End Sub
@@ -394,43 +391,45 @@ Partial Public Class Form1
     ''' key, strings quoted, DWORDs as dword:, binary as hex:, absent values as "name"=-.
     ''' </summary>
     Private Sub BtnExportReg_Click(sender As Object, e As EventArgs) Handles BtnExportReg.Click
-        Dim entries = SelectedBackup()
-        If entries Is Nothing Then Return
+        If NoBackupSelected() Then Return
         Using dialog As New SaveFileDialog With {.Filter = Tr("msg.reg_filter"), .FileName = LsvBackups.SelectedItems(0).Text & ".reg"}
             If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
-            Dim reg As New System.Text.StringBuilder("Windows Registry Editor Version 5.00" & vbCrLf)
-            For Each section In entries.GroupBy(Function(en) $"{en.Hive}\{en.Key}")
-                reg.Append($"{vbCrLf}[{section.Key}]{vbCrLf}")
-                For Each entry In section
-                    Dim value = EntryValue(entry)
-                    reg.Append($"""{entry.Name.Replace("\", "\\").Replace("""", "\""")}""=")
-                    If Not entry.Exists Then
-                        reg.Append("-")
-                    ElseIf entry.Kind = NameOf(RegistryValueKind.DWord) Then
-                        reg.Append($"dword:{value:x8}")
-                    ElseIf entry.Kind = NameOf(RegistryValueKind.Binary) Then
-                        reg.Append("hex:" & entry.Value.Replace("-", ",").ToLowerInvariant())
-                    Else
-                        reg.Append($"""{entry.Value.Replace("\", "\\").Replace("""", "\""")}""")
-                    End If
-                    reg.Append(vbCrLf)
-                Next
-            Next
             Try
+                Dim reg As New System.Text.StringBuilder("Windows Registry Editor Version 5.00" & vbCrLf)
+                For Each section In SelectedBackupEntries().GroupBy(Function(en) $"{en.Hive}\{en.Key}")
+                    reg.Append($"{vbCrLf}[{section.Key}]{vbCrLf}")
+                    For Each entry In section
+                        reg.Append($"""{entry.Name.Replace("\", "\\").Replace("""", "\""")}""=")
+                        If Not entry.Exists Then
+                            reg.Append("-")
+                        ElseIf entry.Kind = NameOf(RegistryValueKind.DWord) Then
+                            reg.Append($"dword:{EntryValue(entry):x8}")
+                        ElseIf entry.Kind = NameOf(RegistryValueKind.Binary) Then
+                            reg.Append("hex:" & entry.Value.Replace("-", ",").ToLowerInvariant())
+                        Else
+                            reg.Append($"""{entry.Value.Replace("\", "\\").Replace("""", "\""")}""")
+                        End If
+                        reg.Append(vbCrLf)
+                    Next
+                Next
                 File.WriteAllText(dialog.FileName, reg.ToString(), System.Text.Encoding.Unicode)
-                StatusLabel.Text = Tr("msg.reg_exported", dialog.FileName)
-                Log(StatusLabel.Text)
+                ReportDone(Tr("msg.reg_exported", dialog.FileName))
             Catch ex As Exception
-                ReportFailure(ex)
+                ReportFailure(Tr("msg.failed", ex.Message))
             End Try
         End Using
     End Sub
 
+    ''' <summary>Gives a job's one-line result in the status line and the log.</summary>
+    Private Sub ReportDone(message As String)
+        StatusLabel.Text = message
+        Log(message)
+    End Sub
+
     ''' <summary>Says that a job failed, in the log, the status line and a message box.</summary>
-    Private Sub ReportFailure(ex As Exception)
-        StatusLabel.Text = Tr("msg.failed", ex.Message)
-        Log(StatusLabel.Text)
-        MessageBox.Show(StatusLabel.Text, Tr("msg.error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+    Private Sub ReportFailure(message As String)
+        ReportDone(message)
+        MessageBox.Show(message, Tr("msg.error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
     ''' <summary>Writes a KnownRegistryKeys value by its name, as a DWORD, string or binary value.</summary>
@@ -503,10 +502,9 @@ Partial Public Class Form1
             End If
             WriteKnownValue("VisualFXSetting", If(all, 2, 3))
             UpdatePerUserSystemParameters()
-            StatusLabel.Text = Tr("msg.visual_applied")
-            Log(StatusLabel.Text)
+            ReportDone(Tr("msg.visual_applied"))
         Catch ex As Exception
-            ReportFailure(ex)
+            ReportFailure(Tr("msg.failed", ex.Message))
         End Try
         SaveSessionBackup()
     End Sub
@@ -553,13 +551,12 @@ Partial Public Class Form1
             If ChkTcpFastOpen.Checked Then netshOk = RunCommand("netsh", "int tcp set global fastopen=enabled") And netshOk
             If ChkTcpChimney.Checked Then netshOk = RunCommand("netsh", "int tcp set global chimney=disabled") And netshOk
             If netshOk Then
-                StatusLabel.Text = Tr("msg.network_applied")
-                Log(StatusLabel.Text)
+                ReportDone(Tr("msg.network_applied"))
             Else
-                ReportFailure(New Exception(Tr("msg.netsh_failed")))
+                ReportFailure(Tr("msg.netsh_failed"))
             End If
         Catch ex As Exception
-            ReportFailure(ex)
+            ReportFailure(Tr("msg.failed", ex.Message))
         End Try
         SaveSessionBackup()
     End Sub
@@ -619,13 +616,12 @@ Partial Public Class Form1
                 Log(Tr("msg.cleanup_location", place.Item1.Text, freed))
                 total += freed
             Next
-            StatusLabel.Text = Tr("msg.cleanup_total", total, skipped)
-            Log(StatusLabel.Text)
+            ReportDone(Tr("msg.cleanup_total", total, skipped))
         Catch ex As Exception
-            ReportFailure(ex)
+            ReportFailure(Tr("msg.failed", ex.Message))
         End Try
         If ChkDismBackup.Checked AndAlso Not RunCommand("dism.exe", "/Online /Cleanup-Image /StartComponentCleanup") Then
-            ReportFailure(New Exception(Tr("msg.dism_failed")))
+            ReportFailure(Tr("msg.dism_failed"))
         End If
     End Sub
 
@@ -715,8 +711,7 @@ Partial Public Class Form1
             End Try
             p.Dispose()
         Next
-        StatusLabel.Text = Tr("msg.memory_trimmed", trimmed)
-        Log(StatusLabel.Text)
+        ReportDone(Tr("msg.memory_trimmed", trimmed))
         LogAvailableMemory(before)
     End Sub
 
@@ -728,10 +723,9 @@ Partial Public Class Form1
         Dim status = RtlAdjustPrivilege(SE_PROF_SINGLE_PROCESS_PRIVILEGE, True, False, wasEnabled)
         If status = 0 Then status = NtSetSystemInformation(SystemMemoryListInformation, command, Marshal.SizeOf(command))
         If status = 0 Then
-            StatusLabel.Text = Tr("msg.standby_cleared")
-            Log(StatusLabel.Text)
+            ReportDone(Tr("msg.standby_cleared"))
         Else
-            ReportFailure(New Exception($"NTSTATUS 0x{status:X8}"))
+            ReportFailure(Tr("msg.failed", $"NTSTATUS 0x{status:X8}"))
         End If
         LogAvailableMemory(before)
     End Sub
@@ -740,10 +734,9 @@ Partial Public Class Form1
     Private Sub BtnReleaseIdle_Click(sender As Object, e As EventArgs) Handles BtnReleaseIdle.Click
         Dim before = ReadMemoryStatus().ullAvailPhys
         If RunCommand("rundll32.exe", "advapi32.dll,ProcessIdleTasks") Then
-            StatusLabel.Text = Tr("msg.idle_released")
-            Log(StatusLabel.Text)
+            ReportDone(Tr("msg.idle_released"))
         Else
-            ReportFailure(New Exception(Tr("msg.idle_failed")))
+            ReportFailure(Tr("msg.idle_failed"))
         End If
         LogAvailableMemory(before)
     End Sub
@@ -759,10 +752,9 @@ Partial Public Class Form1
                     p.Kill()
                     p.WaitForExit(5000)
                 End Using
-                StatusLabel.Text = Tr("msg.process_killed", item.Text, item.Tag)
-                Log(StatusLabel.Text)
+                ReportDone(Tr("msg.process_killed", item.Text, item.Tag))
             Catch ex As Exception
-                ReportFailure(ex)
+                ReportFailure(Tr("msg.failed", ex.Message))
             End Try
         Next
         RefreshProcessList()
