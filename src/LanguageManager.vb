@@ -332,8 +332,9 @@ Public Module LanguageManager
                 ctrl.Text = LangData(key)
             End If
 
-            ' Recurse into child containers
-            If ctrl.HasChildren Then
+            ' Recurse into child containers, and into list views and status strips, whose
+            ' columns and items are not child controls
+            If ctrl.HasChildren OrElse TypeOf ctrl Is ListView OrElse TypeOf ctrl Is StatusStrip Then
                 ApplyTextToControl(ctrl)
             End If
         Next

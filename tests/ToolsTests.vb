@@ -5,11 +5,13 @@ Public Class ToolsTests
     <Fact>
     Sub ChosenLanguageChangesTextsAndIsSaved()
         Dim file = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Lang", "xx.json")
-        IO.File.WriteAllText(file, "{""meta"": {""code"": ""xx"", ""language"": ""Test""}, ""ui"": {""BtnAbout"": ""Info""}}")
+        IO.File.WriteAllText(file, "{""meta"": {""code"": ""xx"", ""language"": ""Test""}, ""ui"": {""BtnAbout"": ""Info"", ""StatusLabel"": ""Bereit"", ""LsvProcesses"": {""col_0"": ""Prozess""}}}")
         Try
             Using f = OpenForm()
                 f.CboLanguage.SelectedItem = f.CboLanguage.Items.Cast(Of Object)().First(Function(i) i.ToString() = "Test")
                 Assert.Equal("Info", f.BtnAbout.Text)
+                Assert.Equal("Prozess", f.ColProcessName.Text)
+                Assert.Equal("Bereit", f.StatusLabel.Text)
                 Assert.Equal("xx", LanguageManager.LoadLanguagePreference())
             End Using
         Finally
