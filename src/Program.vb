@@ -52,7 +52,8 @@ Module Program
                 Dim quotedArgs As New List(Of String)
                 For Each arg In args
                     ' Each argument is quoted with inner quotes doubled, so a b becomes "a b".
-                    quotedArgs.Add("""" & arg.Replace("""", """""") & """")
+                    ' Backslashes before a quote or the end are doubled so they escape nothing.
+                    quotedArgs.Add("""" & Text.RegularExpressions.Regex.Replace(arg, "(\\+)(?=""|$)", "$1$1").Replace("""", """""") & """")
                 Next
                 arguments = String.Join(" ", quotedArgs)
             End If
