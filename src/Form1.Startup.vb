@@ -1,8 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    ' System Tab - Inline Registration
-
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Set form icon from Resources\app.ico.
         Dim icoPath = System.IO.Path.Combine(Application.StartupPath, "Resources\app.ico")

@@ -1,5 +1,5 @@
 #Disable Warning BC42105, BC42106, BC42107
-#Disable Warning CA1416, CA1416, CA1416, CA2101
+#Disable Warning CA1416, CA2101
 Imports Microsoft.Win32
 
 Partial Class Form1
